@@ -11,7 +11,6 @@ Imports Wspolne_RALSAZA.Wspolne_FirmyDB
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public SQLSkryptFileWersje As String
 
 
     Private Sub Form1_Shown(sender As Object, e As EventArgs) Handles Me.Shown

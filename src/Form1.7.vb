@@ -15,62 +15,6 @@ Partial Public Class Form1
     Public Const Reg_Proj As String = "Profilowanie Grid"
 #End If
 
-    Public Const Reg_Proj_XML As String = "ProfilowanieGrid"
-    ''' <summary>
-    ''' Compared as a plain integer with NewProgramVersion from the update service. A build whose
-    ''' number is not raised will keep being offered the same update.
-    ''' </summary>
-    Public Const Reg_Proj_Wersja_Int As Integer = 250226
-    Public LicInfo As RALSAZALicense
-    Public DtOpN As DataTable
-    Public DtChW As DataTable
-    Public DtTwGrN As DataTable
-    Public DtTwChW As DataTable
-    Public Shared konf As Konfiguracja_RALSAZA
-    Public NowaWersja As UpdateProgramVersion
-
-    Public Shared WersjaUprawenien As Integer
-    Public Shared Demo10dni As Boolean
-    Public Shared demodata As DateTime
-
-    Public Shared GTStruct As StructBazaSQL_NonCOM
-    Public Shared SQLSkryptyTabeleStale As Skrypty_SQL
-
-    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents bt_ZapiszUstawienia As System.Windows.Forms.Button
-    Friend WithEvents lb_Status As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents pg1 As System.Windows.Forms.ToolStripProgressBar
-    Friend WithEvents pic_NowaWersja As System.Windows.Forms.PictureBox
-    Private WithEvents DaneOpN As System.Windows.Forms.DataGridView
-    Friend WithEvents bt_KhOpUsun As System.Windows.Forms.Button
-    Friend WithEvents bt_KhOpDodaj As System.Windows.Forms.Button
-    Friend WithEvents bt_KhOpA_Usun As System.Windows.Forms.Button
-    Friend WithEvents bt_KhOpA_Dodaj As System.Windows.Forms.Button
-    Private WithEvents DaneOpW As System.Windows.Forms.DataGridView
-    Private WithEvents DaneChN As System.Windows.Forms.DataGridView
-    Friend WithEvents bt_KhChUsun As System.Windows.Forms.Button
-    Friend WithEvents bt_KhChDodaj As System.Windows.Forms.Button
-    Friend WithEvents bt_KhChA_Usun As System.Windows.Forms.Button
-    Friend WithEvents bt_KhChA_Dodaj As System.Windows.Forms.Button
-    Private WithEvents DaneChW As System.Windows.Forms.DataGridView
-    Private WithEvents DaneTwGrN As System.Windows.Forms.DataGridView
-    Friend WithEvents bt_TwGr_Usun As System.Windows.Forms.Button
-    Private WithEvents DaneTwGrW As System.Windows.Forms.DataGridView
-    Private WithEvents DaneTwChN As System.Windows.Forms.DataGridView
-    Friend WithEvents bt_TwChA_Usun As System.Windows.Forms.Button
-    Friend WithEvents bt_TwChA_Dodaj As System.Windows.Forms.Button
-    Private WithEvents DaneTwChW As System.Windows.Forms.DataGridView
-    Friend WithEvents num_dni_FSFZ As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ch_dni_FSFZ As System.Windows.Forms.CheckBox
-    Friend WithEvents num_dni_ROZ As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ch_dni_ROZ As System.Windows.Forms.CheckBox
-    Friend WithEvents num_dni_MAG As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ch_dni_MAG As System.Windows.Forms.CheckBox
-    Friend WithEvents num_dni_ZKZD As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ch_dni_ZKZD As System.Windows.Forms.CheckBox
-    Friend WithEvents num_dni_ZST As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ch_dni_ZST As System.Windows.Forms.CheckBox
-
 #Region "sprawdz tbl"
 
     Private Function sprawdz_tbl() As Boolean
@@ -248,7 +192,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub pic_NowaWersja_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pic_NowaWersja_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic_NowaWersja.Click
         ' Checks rights before reusing the menu handler, which ignores its sender and e arguments.
         If Me.NowaWersja.NewProgramVersionRightsRequired > WersjaUprawenien Then
             blad("Nowa wersja programu wymaga zakupienia aktualizacji." & Chr(13) & Chr(10) & "Aktualizacja niemożliwa.", Nothing, Nothing, Nothing)
@@ -355,34 +299,34 @@ Partial Public Class Form1
         KopiujPozycjeGrid(DaneChN, DaneChW, bt_KhChDodaj, False)
     End Sub
 
-    Private Sub bt_KhChA_Usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_KhChA_Usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_KhChA_Usun.Click
         KopiujPozycjeGrid(DaneChW, DaneChN, bt_KhChA_Usun, True)
     End Sub
 
-    Private Sub bt_KhChA_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_KhChA_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_KhChA_Dodaj.Click
         KopiujPozycjeGrid(DaneChN, DaneChW, bt_KhChA_Dodaj, True)
     End Sub
 #End Region
 
 #Region "Tw"
 
-    Private Sub bt_TwGr_Usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwGr_Usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwGr_Usun.Click
         KopiujPozycjeGrid(DaneTwGrW, DaneTwGrN, bt_TwGr_Usun, False)
     End Sub
 
-    Private Sub bt_TwGr_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwGr_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwGr_Dodaj.Click
         KopiujPozycjeGrid(DaneTwGrN, DaneTwGrW, bt_TwGr_Usun, False)
     End Sub
 
-    Private Sub bt_TwGrA_Usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwGrA_Usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwGrA_Usun.Click
         KopiujPozycjeGrid(DaneTwGrW, DaneTwGrN, bt_TwGr_Usun, True)
     End Sub
 
-    Private Sub bt_TwGrA_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwGrA_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwGrA_Dodaj.Click
         KopiujPozycjeGrid(DaneTwGrN, DaneTwGrW, bt_TwGr_Usun, True)
     End Sub
 
-    Private Sub bt_TwKopiuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwKopiuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwKopiuj.Click
         Dim zapisano As Boolean = False
         Dim sukces As Boolean = True
         Dim dt As DataTable
@@ -412,15 +356,15 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub bt_TwChUsun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwChUsun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwChUsun.Click
         KopiujPozycjeGrid(DaneTwChW, DaneTwChN, bt_TwChA_Usun, False)
     End Sub
 
-    Private Sub bt_TwChDodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwChDodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwChDodaj.Click
         KopiujPozycjeGrid(DaneTwChN, DaneTwChW, bt_TwChA_Dodaj, False)
     End Sub
 
-    Private Sub bt_TwChA_Usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwChA_Usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwChA_Usun.Click
         KopiujPozycjeGrid(DaneTwChW, DaneTwChN, bt_TwChA_Usun, True)
     End Sub
 
@@ -428,29 +372,29 @@ Partial Public Class Form1
 
 #Region "Ilosc dni"
 
-    Private Sub ch_dni_FSFZ_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ch_dni_FSFZ_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ch_dni_FSFZ.CheckedChanged
         ' The day count is editable only while its checkbox is ticked. The same pattern applies to
         ' every document type below.
         Me.num_dni_FSFZ.Enabled = ch_dni_FSFZ.Checked
     End Sub
 
-    Private Sub ch_dni_ZKZD_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ch_dni_ZKZD_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ch_dni_ZKZD.CheckedChanged
         Me.num_dni_ZKZD.Enabled = ch_dni_ZKZD.Checked
     End Sub
 
-    Private Sub ch_dni_MAG_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ch_dni_MAG_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ch_dni_MAG.CheckedChanged
         Me.num_dni_MAG.Enabled = ch_dni_MAG.Checked
     End Sub
 
-    Private Sub ch_dni_ROZ_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ch_dni_ROZ_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ch_dni_ROZ.CheckedChanged
         Me.num_dni_ROZ.Enabled = ch_dni_ROZ.Checked
     End Sub
 
-    Private Sub ch_dni_ZST_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ch_dni_ZST_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ch_dni_ZST.CheckedChanged
         Me.num_dni_ZST.Enabled = ch_dni_ZST.Checked
     End Sub
 
-    Private Sub bt_dni_kopiujPRC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_dni_kopiujPRC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_dni_kopiujPRC.Click
         Dim zapisano As Boolean = False
         Dim sukces As Boolean = True
         Dim dt As DataTable
@@ -483,7 +427,7 @@ Partial Public Class Form1
 
 #Region "Opieku Wystaw"
 
-    Private Sub bt_wyst_kopiujPRC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_wyst_kopiujPRC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_wyst_kopiujPRC.Click
         Dim zapisano As Boolean = False
         Dim sukces As Boolean = True
         Dim dt As DataTable
@@ -517,7 +461,7 @@ Partial Public Class Form1
 #End Region
 #Region "Tw_Ch"
 
-    Private Sub bt_TwChA_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_TwChA_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TwChA_Dodaj.Click
         KopiujPozycjeGrid(DaneTwChN, DaneTwChW, bt_TwChA_Dodaj, True)
     End Sub
 
@@ -532,7 +476,7 @@ Partial Public Class Form1
         bt_KhOpUsun_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub daneChW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub daneChW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneChW.CellDoubleClick
         bt_KhChUsun_Click(Nothing, Nothing)
     End Sub
 
@@ -547,19 +491,19 @@ Partial Public Class Form1
         bt_KhOpDodaj_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub DaneTwGrW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DaneTwGrW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwGrW.CellDoubleClick
         bt_TwGr_Usun_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub DaneTwGrN_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DaneTwGrN_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwGrN.CellDoubleClick
         bt_TwGr_Dodaj_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub DaneTwChW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DaneTwChW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwChW.CellDoubleClick
         bt_TwChUsun_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub DaneTwChN_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DaneTwChN_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwChN.CellDoubleClick
         bt_TwChDodaj_Click(Nothing, Nothing)
     End Sub
 

@@ -21,7 +21,6 @@ Partial Public Class Form1
     ''' with it must use the same scale.
     ''' </summary>
     Public Shared MinWersjaUprawenien As Integer = Int(2502.26)       'Minimalna wersja uprawnień jaką mogą nadawać tego typu pliki licencyjne - liczona wg#(Rok*10000)+ (Miesiac * 100) + DZień
-    Public Const Reg_Proj As String = "Profilowanie Grid"    'Katalog
     Public Const Reg_Proj_XML As String = "ProfilowanieGrid"    'Nazwa pliku XML dla automatycznego wykrywania zmian wersji
     Public Const Reg_Proj_ObslugiwaneWersje As String = "Insert GT 1.22-1.83"
     Public Const Reg_Proj_Wersja As String = "2.502 26.02.2025 (Insert GT 1.22-1.83)"
