@@ -1,4 +1,4 @@
--- Stand-in for the GT (Insert GT) SQL Server database, for PostgreSQL 15, run by psql as the
+-- Stand-in for the GT SQL Server database, for PostgreSQL 15, run by psql as the
 -- superuser (it drops and creates the database). It holds: the login role; the objects that let
 -- the T-SQL that the program sends run here (string +, ISNULL, GETDATE, object_id,
 -- object_definition, sysobjects, sys.databases, sys.extended_properties, int to bit assignment);
@@ -6,11 +6,15 @@
 -- the program and the stand-ins read, with rows; and GT's original procedures that the program's
 -- versioned scripts alter. gt_IdUzytkownika() stands for the GT user of the session (GT sets it).
 \set ON_ERROR_STOP on
-SELECT 'CREATE ROLE gtadmin LOGIN PASSWORD ''gtadmin''' WHERE NOT EXISTS (SELECT FROM pg_roles WHERE rolname = 'gtadmin') \gexec
+SET client_min_messages = warning;
+SELECT 'CREATE ROLE gtadmin LOGIN CREATEDB PASSWORD ''gtadmin''' WHERE NOT EXISTS (SELECT FROM pg_roles WHERE rolname = 'gtadmin') \gexec
+ALTER ROLE gtadmin CREATEDB;
+ALTER ROLE gtadmin SET search_path = dbo, public;
 DROP DATABASE IF EXISTS gtfirma WITH (FORCE);
 CREATE DATABASE gtfirma OWNER gtadmin;
 
 \connect postgres
+SET client_min_messages = warning;
 CREATE SCHEMA IF NOT EXISTS sys;
 CREATE OR REPLACE VIEW sys.databases AS
     SELECT datname::varchar AS name, oid::int AS database_id FROM pg_database WHERE NOT datistemplate AND datname <> 'postgres';
@@ -18,9 +22,9 @@ GRANT USAGE ON SCHEMA sys TO PUBLIC;
 GRANT SELECT ON sys.databases TO PUBLIC;
 
 \connect gtfirma
+SET client_min_messages = warning;
 -- T-SQL assigns 0 and 1 to bit (here boolean) columns.
 UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND casttarget = 'boolean'::regtype;
-ALTER DATABASE gtfirma SET search_path = dbo, public;
 SET ROLE gtadmin;
 CREATE SCHEMA dbo;
 CREATE SCHEMA sys;
@@ -57,14 +61,14 @@ CREATE FUNCTION dbo.gt_IdUzytkownika() RETURNS int LANGUAGE sql STABLE AS $$ SEL
 CREATE TABLE dbo.pd_Firma (pd_Nazwa varchar(250) NOT NULL, pd_NIP varchar(20) NOT NULL);
 INSERT INTO dbo.pd_Firma VALUES ('Hurtownia Przykładowa Sp. z o.o.', '525-000-12-34');
 
-CREATE TABLE dbo.pd_Uzytkownik (uz_Id int PRIMARY KEY, uz_Imie varchar(50) NOT NULL, uz_Nazwisko varchar(50) NOT NULL,
+CREATE TABLE dbo.pd_Uzytkownik (uz_Id int PRIMARY KEY, uz_Login varchar(50) NOT NULL, uz_Imie varchar(50) NOT NULL, uz_Nazwisko varchar(50) NOT NULL,
     uz_Haslo varchar(50) NOT NULL, uz_Status int NOT NULL, uz_IdMagazynu int, uz_IdKasy int);
 INSERT INTO dbo.pd_Uzytkownik VALUES
-    (1, 'Jan', 'Szef', 'szef', 1, 1, 1),
-    (2, 'Anna', 'Nowak', 'anna', 1, 1, NULL),
-    (3, 'Piotr', 'Wiśniewski', 'piotr', 1, 1, NULL),
-    (4, 'Ewa', 'Zielińska', 'ewa', 1, 1, 2),
-    (5, 'Marek', 'Lewandowski', 'marek', 0, 1, NULL);
+    (1, 'szef', 'Jan', 'Szef', 'szef', 1, 1, 1),
+    (2, 'anowak', 'Anna', 'Nowak', 'anna', 1, 1, NULL),
+    (3, 'pwisniewski', 'Piotr', 'Wiśniewski', 'piotr', 1, 1, NULL),
+    (4, 'ezielinska', 'Ewa', 'Zielińska', 'ewa', 1, 1, 2),
+    (5, 'mlewandowski', 'Marek', 'Lewandowski', 'marek', 0, 1, NULL);
 
 CREATE TABLE dbo.sl_CechaKh (ckh_Id int PRIMARY KEY, ckh_Nazwa varchar(50) NOT NULL);
 INSERT INTO dbo.sl_CechaKh VALUES (1, 'Hurt'), (2, 'Detal'), (3, 'Eksport');

@@ -123,12 +123,12 @@ End Module
 Public Module Wspolne_FirmyDB
     ''' <summary>True when the company's NIP equals the given one, digits compared; an empty one matches nothing.</summary>
     Public Function SprawdzNip(ByVal polaczenie As SqlConnection, ByVal nip As String, ByVal Komunikat As Boolean, ByVal trans As SqlTransaction) As Boolean
-        Dim cyfry As String = Cyfry(nip)
-        If cyfry.Length = 0 Then Return False
+        Dim szukane As String = Cyfry(nip)
+        If szukane.Length = 0 Then Return False
         Dim tabela As New DataTable
         If Not sql_Select(polaczenie, True, tabela, "SELECT pd_NIP FROM dbo.pd_Firma", "Błąd odczytu NIP podmiotu", trans) Then Return False
         For Each wiersz As DataRow In tabela.Rows
-            If Cyfry(wiersz(0).ToString) = cyfry Then Return True
+            If Cyfry(wiersz(0).ToString) = szukane Then Return True
         Next
         Return False
     End Function
