@@ -136,7 +136,11 @@ Public Module Pomocnik
                     Widziane.Add("NIEOCZEKIWANE")
                     f.DialogResult = DialogResult.Cancel
                 Else
-                    odpowiedzi.Dequeue()(f)
+                    Try
+                        odpowiedzi.Dequeue()(f)
+                    Catch ex As Exception
+                        Widziane.Add("NIEOCZEKIWANE " & ex.ToString)
+                    End Try
                 End If
                 Return
             End If
@@ -169,4 +173,67 @@ Public Module Pomocnik
         Pole(Of ComboBox)(f, "mgx_combo").SelectedIndex = i
         Application.DoEvents()
     End Sub
+End Module
+
+Public Module PomocnikFormy
+    ''' <summary>True when a dialog whose caption or text holds this was shown.</summary>
+    Public Function Pokazano(ByVal tekst As String) As Boolean
+        Return Widziane.Any(Function(w) w.Contains(tekst))
+    End Function
+
+    ''' <summary>All four profilings on, as the program configuration leaves them, and the tabs set by the program.</summary>
+    Public Sub WlaczWszystko(ByVal f As Form1)
+        Form1.konf.VBool4 = True : Form1.konf.VBool5 = True : Form1.konf.VBool6 = True : Form1.konf.VBool7 = True
+        Wywolaj(f, "SprawdzLicencjeUstawienia", New Object() {Nothing})
+    End Sub
+
+    Public Sub Zaznacz(ByVal g As DataGridView, ByVal idObiektu As Integer)
+        g.ClearSelection()
+        g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = idObiektu).Selected = True
+    End Sub
+
+    ''' <summary>Clicks a button of the main window, its tab page chosen first as a user does.</summary>
+    Public Sub Kliknij(ByVal f As Form1, ByVal przycisk As String)
+        Dim b As Button = Pole(Of Button)(f, przycisk)
+        Dim c As Control = b.Parent
+        While c IsNot Nothing AndAlso Not TypeOf c Is TabPage
+            c = c.Parent
+        End While
+        If c IsNot Nothing Then Pole(Of TabControl)(f, "tbc").SelectedTab = CType(c, TabPage)
+        b.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Menu(ByVal f As Form1, ByVal pozycja As String)
+        Pole(Of ToolStripMenuItem)(f, pozycja).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Public Function Definicja(ByVal procedura As String) As String
+        Return CStr(Wartosc("SELECT OBJECT_DEFINITION(OBJECT_ID('dbo." & procedura & "'))"))
+    End Function
+
+    ''' <summary>Ticks the given employees in the employee picker, then OK or cancel.</summary>
+    Public Function WybierzWPickerze(ByVal zatwierdz As Boolean, ParamArray uzIds As Integer()) As Action(Of Form)
+        Return Sub(w)
+                   Dim g As DataGridView = Kontrolka(Of DataGridView)(w, "dgvDanePrac")
+                   For Each r As DataGridViewRow In g.Rows
+                       If uzIds.Contains(CInt(r.Cells(0).Value)) Then
+                           g.CurrentCell = r.Cells(1)
+                           r.Cells(1).Value = True
+                       End If
+                   Next
+                   Kontrolka(Of Button)(w, If(zatwierdz, "bt_ok", "bt_anuluj")).PerformClick()
+               End Sub
+    End Function
+End Module
+
+Public Module PomocnikKontrolek
+    Public Function Ch(ByVal f As Form1, ByVal nazwa As String) As CheckBox
+        Return Pole(Of CheckBox)(f, nazwa)
+    End Function
+
+    Public Function Num(ByVal f As Form1, ByVal nazwa As String) As NumericUpDown
+        Return Pole(Of NumericUpDown)(f, nazwa)
+    End Function
 End Module
