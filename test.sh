@@ -9,7 +9,7 @@ runuser -u postgres -- psql -q -c "DROP DATABASE IF EXISTS gtfirma_wzor" -c "CRE
 cp -r "$HOME/.nuget/packages/nunit.consolerunner/3.16.3/tools/." bin/Testy/
 cd bin/Testy
 export MONO_IOMAP=all
-uruchom=(mono nunit3-console.exe ProfilowanieGrid.Testy.dll --inprocess --workers=0 --noresult "$@")
+uruchom=(mono nunit3-console.exe ProfilowanieGrid.Testy.dll --inprocess --workers=0 --noresult --timeout=180000 "$@")
 [ -n "${DISPLAY:-}" ] || uruchom=(xvfb-run -a -s "-screen 0 1280x1024x24" "${uruchom[@]}")
 set +e
 "${uruchom[@]}" | tee /tmp/testy.log

@@ -376,6 +376,8 @@ Partial Public Class Form1
 
                     End If
 
+                Else
+                    PozycjaPocz += 2
                 End If
 
             End If
