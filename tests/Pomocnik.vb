@@ -237,3 +237,20 @@ Public Module PomocnikKontrolek
         Return Pole(Of NumericUpDown)(f, nazwa)
     End Function
 End Module
+
+''' <summary>Each test starts on a fresh copy of the seeded GT database and ends with the program closed.</summary>
+Public MustInherit Class TestFormy
+    Protected f As Form1
+
+    <SetUp>
+    Public Sub Przygotuj()
+        NowaBaza()
+    End Sub
+
+    <TearDown>
+    Public Sub Sprzatnij()
+        Zamknij(f)
+        f = Nothing
+        Assert.That(Widziane, Has.None.StartsWith("NIEOCZEKIWANE"), String.Join(" / ", Widziane))
+    End Sub
+End Class

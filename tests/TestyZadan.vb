@@ -4,19 +4,7 @@ Imports Profilowanie_Grid
 ''' <summary>One test for each job of the program, through Form1 as the program joins it.</summary>
 <TestFixture>
 Public Class TestyZadan
-    Private f As Form1
-
-    <SetUp>
-    Public Sub Przygotuj()
-        NowaBaza()
-    End Sub
-
-    <TearDown>
-    Public Sub Sprzatnij()
-        Zamknij(f)
-        f = Nothing
-        Assert.That(Widziane, Has.None.StartsWith("NIEOCZEKIWANE"), String.Join(" / ", Widziane))
-    End Sub
+    Inherits TestFormy
 
     <Test>
     Public Sub Start_TworzyTabeleWidokProcedury_IPokazujePracownikow()

@@ -4,19 +4,7 @@ Imports Profilowanie_Grid
 ''' <summary>The rules, branches and error paths that the jobs rest on.</summary>
 <TestFixture>
 Public Class TestyZasad
-    Private f As Form1
-
-    <SetUp>
-    Public Sub Przygotuj()
-        NowaBaza()
-    End Sub
-
-    <TearDown>
-    Public Sub Sprzatnij()
-        Zamknij(f)
-        f = Nothing
-        Assert.That(Widziane, Has.None.StartsWith("NIEOCZEKIWANE"), String.Join(" / ", Widziane))
-    End Sub
+    Inherits TestFormy
 
     Private Function Flagi(ByVal p As Boolean, ByVal c As Boolean, ByVal w As Boolean, ByVal h As Boolean, ByVal tekst As String, ByVal oryginalna As Boolean) As String
         Form1.konf.VBool5 = p : Form1.konf.VBool6 = c : Form1.konf.VBool7 = w : Form1.konf.VBool4 = h

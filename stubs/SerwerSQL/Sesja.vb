@@ -31,7 +31,6 @@ Public Class Sesja
             strumien = klient.GetStream
             Do
                 Dim p As Pakiet = CzytajPakiet(strumien)
-                If Environment.GetEnvironmentVariable("SERWERSQL_DEBUG") = "1" AndAlso p IsNot Nothing Then Console.WriteLine("pakiet " & p.Typ & ": " & BitConverter.ToString(p.Dane))
                 If p Is Nothing Then Exit Do
                 Select Case p.Typ
                     Case PreLogin : OdpowiedzPreLogin()
@@ -55,7 +54,6 @@ Public Class Sesja
     End Sub
 
     Private Sub Wyslij()
-        If Environment.GetEnvironmentVariable("SERWERSQL_DEBUG") = "1" Then Console.WriteLine("odpowiedz: " & BitConverter.ToString(odp.Bajty))
         WyslijPakiet(strumien, TypOdpowiedzi, odp.Bajty, rozmiarPakietu)
     End Sub
 
@@ -269,72 +267,83 @@ Public Class Sesja
     ''' <summary>Runs one statement under a savepoint when a transaction is open.</summary>
     Private Sub Polecenie(ByVal l As List(Of Leksem), ByVal parametry As List(Of NpgsqlParameter), ByVal zakonczenie As Byte)
         Dim z As List(Of Leksem) = Znaczace(l)
-        If transakcja IsNot Nothing Then transakcja.Save("tds")
-        Try
-            If z(0).Jest("IF") Then
-                Dim i As Integer = l.IndexOf(z(1))
-                Dim negacja As Boolean = z(1).Jest("NOT")
-                If negacja Then i = NastepnyZnaczacy(l, i + 1)
-                If Not l(i).Jest("EXISTS") Then Throw New SqlBlad(102, "The stand-in runs IF only as IF [NOT] EXISTS (...).")
-                Dim otwarcie As Integer = NastepnyZnaczacy(l, i + 1)
-                Dim koniec As Integer = Zamkniecie(l, otwarcie)
-                Dim warunek As Boolean
-                Using cmd As New NpgsqlCommand("SELECT EXISTS " & NaPostgres(l.GetRange(otwarcie, koniec - otwarcie + 1)), pg)
-                    cmd.Parameters.AddRange(parametry.Select(Function(p) p.Clone).ToArray)
-                    warunek = CBool(cmd.ExecuteScalar) Xor negacja
-                End Using
-                Dim e As Integer = IndeksElse(l, koniec + 1)
-                Dim galaz As List(Of Leksem)
-                If warunek Then
-                    galaz = l.GetRange(koniec + 1, If(e < 0, l.Count, e) - koniec - 1)
-                Else
-                    galaz = If(e < 0, New List(Of Leksem), l.GetRange(e + 1, l.Count - e - 1))
-                End If
-                If Znaczace(galaz).Count > 0 Then Polecenie(galaz, parametry, zakonczenie)
-            ElseIf z(0).Jest("DROP") AndAlso (z(1).Jest("PROC") OrElse z(1).Jest("PROCEDURE")) Then
-                Dim od As Integer = l.IndexOf(z(1)) + 1
-                Do
-                    Dim nazwa As String = NazwaProcedury(l, od)
-                    If Katalog("DELETE FROM sys.procedury_zastepcze WHERE nazwa = @nazwa", nazwa, Nothing) = 0 Then
-                        Throw New SqlBlad(3701, "Cannot drop the procedure '" & nazwa & "', because it does not exist or you do not have permission.")
-                    End If
-                    Dim n As Integer = NastepnyZnaczacy(l, od)
-                    If n < 0 OrElse l(n).Tekst <> "," Then Exit Do
-                    od = n + 1
-                Loop
-                odp.Done(zakonczenie, DoneMore, 0)
-            Else
-                Using cmd As New NpgsqlCommand(NaPostgres(l), pg)
-                    cmd.Parameters.AddRange(parametry.Select(Function(p) p.Clone).ToArray)
-                    Using czytnik As NpgsqlDataReader = cmd.ExecuteReader
-                        If czytnik.FieldCount > 0 Then
-                            Dim nazwy As New List(Of String)
-                            Dim typy As New List(Of Type)
-                            For k As Integer = 0 To czytnik.FieldCount - 1
-                                nazwy.Add(czytnik.GetName(k))
-                                typy.Add(czytnik.GetFieldType(k))
-                            Next
-                            Dim wiersze As New List(Of Object())
-                            While czytnik.Read
-                                Dim w(czytnik.FieldCount - 1) As Object
-                                For k As Integer = 0 To w.Length - 1
-                                    w(k) = If(czytnik.IsDBNull(k), Nothing, czytnik.GetValue(k))
-                                Next
-                                wiersze.Add(w)
-                            End While
-                            odp.Wynik(nazwy, typy, wiersze)
-                            odp.Done(zakonczenie, DoneMore Or DoneCount, wiersze.Count)
-                        Else
-                            czytnik.Close()
-                            Dim ile As Integer = czytnik.RecordsAffected
-                            odp.Done(zakonczenie, If(ile >= 0, DoneMore Or DoneCount, DoneMore), Math.Max(ile, 0))
-                        End If
+        PodSavepointem(Sub()
+                If z(0).Jest("IF") Then
+                    Dim i As Integer = l.IndexOf(z(1))
+                    Dim negacja As Boolean = z(1).Jest("NOT")
+                    If negacja Then i = NastepnyZnaczacy(l, i + 1)
+                    If Not l(i).Jest("EXISTS") Then Throw New SqlBlad(102, "The stand-in runs IF only as IF [NOT] EXISTS (...).")
+                    Dim otwarcie As Integer = NastepnyZnaczacy(l, i + 1)
+                    Dim koniec As Integer = Zamkniecie(l, otwarcie)
+                    Dim warunek As Boolean
+                    Using cmd As New NpgsqlCommand("SELECT EXISTS " & NaPostgres(l.GetRange(otwarcie, koniec - otwarcie + 1)), pg)
+                        cmd.Parameters.AddRange(parametry.Select(Function(p) p.Clone).ToArray)
+                        warunek = CBool(cmd.ExecuteScalar) Xor negacja
                     End Using
-                End Using
-            End If
-            If transakcja IsNot Nothing Then transakcja.Release("tds")
-        Catch ex As Exception
-            If transakcja IsNot Nothing Then transakcja.Rollback("tds")
+                    Dim e As Integer = IndeksElse(l, koniec + 1)
+                    Dim galaz As List(Of Leksem)
+                    If warunek Then
+                        galaz = l.GetRange(koniec + 1, If(e < 0, l.Count, e) - koniec - 1)
+                    Else
+                        galaz = If(e < 0, New List(Of Leksem), l.GetRange(e + 1, l.Count - e - 1))
+                    End If
+                    If Znaczace(galaz).Count > 0 Then Polecenie(galaz, parametry, zakonczenie)
+                ElseIf z(0).Jest("DROP") AndAlso (z(1).Jest("PROC") OrElse z(1).Jest("PROCEDURE")) Then
+                    Dim od As Integer = l.IndexOf(z(1)) + 1
+                    Do
+                        Dim nazwa As String = NazwaProcedury(l, od)
+                        If Katalog("DELETE FROM sys.procedury_zastepcze WHERE nazwa = @nazwa", nazwa, Nothing) = 0 Then
+                            Throw New SqlBlad(3701, "Cannot drop the procedure '" & nazwa & "', because it does not exist or you do not have permission.")
+                        End If
+                        Dim n As Integer = NastepnyZnaczacy(l, od)
+                        If n < 0 OrElse l(n).Tekst <> "," Then Exit Do
+                        od = n + 1
+                    Loop
+                    odp.Done(zakonczenie, DoneMore, 0)
+                Else
+                    Using cmd As New NpgsqlCommand(NaPostgres(l), pg)
+                        cmd.Parameters.AddRange(parametry.Select(Function(p) p.Clone).ToArray)
+                        Using czytnik As NpgsqlDataReader = cmd.ExecuteReader
+                            If czytnik.FieldCount > 0 Then
+                                Dim nazwy As New List(Of String)
+                                Dim typy As New List(Of Type)
+                                For k As Integer = 0 To czytnik.FieldCount - 1
+                                    nazwy.Add(czytnik.GetName(k))
+                                    typy.Add(czytnik.GetFieldType(k))
+                                Next
+                                Dim wiersze As New List(Of Object())
+                                While czytnik.Read
+                                    Dim w(czytnik.FieldCount - 1) As Object
+                                    For k As Integer = 0 To w.Length - 1
+                                        w(k) = If(czytnik.IsDBNull(k), Nothing, czytnik.GetValue(k))
+                                    Next
+                                    wiersze.Add(w)
+                                End While
+                                odp.Wynik(nazwy, typy, wiersze)
+                                odp.Done(zakonczenie, DoneMore Or DoneCount, wiersze.Count)
+                            Else
+                                czytnik.Close()
+                                Dim ile As Integer = czytnik.RecordsAffected
+                                odp.Done(zakonczenie, If(ile >= 0, DoneMore Or DoneCount, DoneMore), Math.Max(ile, 0))
+                            End If
+                        End Using
+                    End Using
+                End If
+        End Sub)
+    End Sub
+
+    ''' <summary>Runs the work; inside a transaction under a savepoint, so a failed statement does not end the transaction.</summary>
+    Private Sub PodSavepointem(ByVal praca As Action)
+        If transakcja Is Nothing Then
+            praca()
+            Return
+        End If
+        transakcja.Save("tds")
+        Try
+            praca()
+            transakcja.Release("tds")
+        Catch
+            transakcja.Rollback("tds")
             Throw
         End Try
     End Sub
@@ -353,24 +362,19 @@ Public Class Sesja
         Dim od As Integer = l.IndexOf(z(1)) + 1
         Dim nazwa As String = NazwaProcedury(l, od)
         Dim definicja As String = sql.Trim
-        If transakcja IsNot Nothing Then transakcja.Save("tds")
-        Try
-            If z(0).Jest("CREATE") Then
-                If Istnieje(nazwa) Then
-                    Throw New SqlBlad(2714, "There is already an object named '" & nazwa & "' in the database.")
+        PodSavepointem(Sub()
+                If z(0).Jest("CREATE") Then
+                    If Istnieje(nazwa) Then
+                        Throw New SqlBlad(2714, "There is already an object named '" & nazwa & "' in the database.")
+                    End If
+                    Katalog("INSERT INTO sys.procedury_zastepcze (nazwa, definicja) VALUES (@nazwa, @definicja)", nazwa, definicja)
+                Else
+                    definicja = "CREATE" & definicja.Substring(5)
+                    If Katalog("UPDATE sys.procedury_zastepcze SET definicja = @definicja WHERE nazwa = @nazwa", nazwa, definicja) = 0 Then
+                        Throw New SqlBlad(208, "Invalid object name '" & nazwa & "'.")
+                    End If
                 End If
-                Katalog("INSERT INTO sys.procedury_zastepcze (nazwa, definicja) VALUES (@nazwa, @definicja)", nazwa, definicja)
-            Else
-                definicja = "CREATE" & definicja.Substring(5)
-                If Katalog("UPDATE sys.procedury_zastepcze SET definicja = @definicja WHERE nazwa = @nazwa", nazwa, definicja) = 0 Then
-                    Throw New SqlBlad(208, "Invalid object name '" & nazwa & "'.")
-                End If
-            End If
-            If transakcja IsNot Nothing Then transakcja.Release("tds")
-        Catch ex As Exception
-            If transakcja IsNot Nothing Then transakcja.Rollback("tds")
-            Throw
-        End Try
+        End Sub)
         odp.Done(If(jestRpc, CByte(&HFF), CByte(&HFD)), DoneMore, 0)
     End Sub
 
