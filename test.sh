@@ -2,7 +2,6 @@
 # Builds everything and runs the tests against the stand-ins (see README.md).
 set -euo pipefail
 cd "$(dirname "$0")"
-dotnet build stubs/SerwerSQL/SerwerSQL.vbproj -c Release -v q -nologo
 dotnet build tests/ProfilowanieGrid.Testy.vbproj -v q -nologo
 bash stubs/uslugi.sh --nowa-baza
 runuser -u postgres -- psql -q -c "DROP DATABASE IF EXISTS gtfirma_wzor" -c "CREATE DATABASE gtfirma_wzor TEMPLATE gtfirma OWNER gtadmin"

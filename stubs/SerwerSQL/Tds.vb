@@ -61,6 +61,8 @@ End Module
 ''' <summary>Builds the tokens of one response.</summary>
 Public Class Odpowiedz
     Public ReadOnly Bufor As New MemoryStream
+    ''' <summary>Types sent with a length byte; every other type goes as nvarchar(max) or varbinary(max) (PLP).</summary>
+    Private Shared ReadOnly StalejDlugosci As Type() = {GetType(Integer), GetType(Long), GetType(Short), GetType(Boolean), GetType(Double), GetType(Single), GetType(Decimal), GetType(DateTime)}
     Private ReadOnly w As New BinaryWriter(Bufor)
 
     Public Sub BVarchar(ByVal tekst As String)
@@ -177,7 +179,7 @@ Public Class Odpowiedz
 
     Private Sub Wartosc(ByVal t As Type, ByVal v As Object, ByVal skala As Integer)
         Dim pusta As Boolean = v Is Nothing OrElse TypeOf v Is DBNull
-        If t Is GetType(Byte()) OrElse Not (t Is GetType(Integer) OrElse t Is GetType(Long) OrElse t Is GetType(Short) OrElse t Is GetType(Boolean) OrElse t Is GetType(Double) OrElse t Is GetType(Single) OrElse t Is GetType(Decimal) OrElse t Is GetType(DateTime)) Then
+        If Not StalejDlugosci.Contains(t) Then
             If pusta Then
                 w.Write(ULong.MaxValue)
                 Return

@@ -71,8 +71,7 @@ Public Class Konfiguracja_RALSAZA
         Dim dzis As Date
         Dim start As Date
         If tabela.Rows.Count = 0 Then
-            If Not sql_Exec(sqlConn, True, "INSERT INTO dbo.ralsaza_DemoCzasowa (dc_Program, dc_Start) VALUES (@program, GETDATE())", "Błąd zapisu wersji próbnej", Nothing,
-                            {New SqlParameter("@program", SqlDbType.Int) With {.Value = programNumer}}) Then Return False
+            If Not sql_Exec(sqlConn, True, "INSERT INTO dbo.ralsaza_DemoCzasowa (dc_Program, dc_Start) VALUES (@program, GETDATE())", "Błąd zapisu wersji próbnej", Nothing, program) Then Return False
             start = Date.Today
             dzis = Date.Today
             tekst = TekstStart
