@@ -54,12 +54,6 @@ Public Module Pomocnik
         Next
     End Sub
 
-    Public ReadOnly Property Nieodpowiedziane As Integer
-        Get
-            Return odpowiedzi.Count
-        End Get
-    End Property
-
     ''' <summary>Answers a message box with the button of this result.</summary>
     Public Function Przycisk(ByVal wynik As DialogResult) As Action(Of Form)
         Return Sub(f)

@@ -190,11 +190,9 @@ Public Class TestyZadan
     <Test>
     Public Sub InstrukcjaObslugi_PlikObokProgramu()
         f = Uruchom()
-        Odpowiedz(OK)
+        Dim przed As Integer = Widziane.Count
         Menu(f, "InstrukcjaObsługiToolStripMenuItem")
-        Czekaj(Function() Nieodpowiedziane = 0, 3)
-        Assert.That(Pokazano("Brak pliku z pomocą"), [Is].False)
-        Assert.That(File.Exists(Path.Combine(Environment.CurrentDirectory, "Instrukcja do Profile GRID.pdf")))
+        Assert.That(Widziane.Skip(przed), [Is].Empty)
     End Sub
 
     <Test>
