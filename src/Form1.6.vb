@@ -174,10 +174,9 @@ Partial Public Class Form1
 
 
         Try
-            ' The executable path is the command line with quotes removed and cut at the first
-            ' dot. For example, "C:\Prog\Grid.exe" gives C:\Prog\Grid, whose directory C:\Prog
-            ' holds the Skrypty folder.
-            SQLSkryptKatalog = Path.Combine(Path.GetDirectoryName(Path.GetFullPath(Environment.CommandLine.Replace("""", "").Split(CChar("."))(0))), "Skrypty")
+            ' The Skrypty folder lies in the executable's directory: for C:\Prog\Grid.exe it is
+            ' C:\Prog\Skrypty.
+            SQLSkryptKatalog = Path.Combine(Application.StartupPath, "Skrypty")
             SQLSkryptFileStaly = Path.Combine(SQLSkryptKatalog, "profil_grid.sql.trc")
             If (File.Exists(SQLSkryptFileStaly)) = False Then
                 blad("Brak pliku ze skryptami SQL: " & SQLSkryptFileStaly, Nothing, Nothing, Nothing)
@@ -185,7 +184,8 @@ Partial Public Class Form1
                 End
             End If
         Catch ex As Exception
-            SQLSkryptFileStaly = System.IO.Directory.GetCurrentDirectory & Path.Combine("Skrypt", "profil_grid.sql.trc")
+            SQLSkryptKatalog = Path.Combine(System.IO.Directory.GetCurrentDirectory, "Skrypty")
+            SQLSkryptFileStaly = Path.Combine(SQLSkryptKatalog, "profil_grid.sql.trc")
         End Try
 
 
@@ -277,16 +277,19 @@ Partial Public Class Form1
             If (File.Exists(SQLSkryptFileWersje)) = False Then
                 blad("Brak pliku ze skryptami SQL dla tej wersji Insert GT 1." & GTStruct.GTWersja.ToString & ": " & SQLSkryptFileWersje, Nothing, Nothing, Nothing)
                 ZamknijSQL()
+                End
             End If
         Catch ex As Exception
             blad("Brak/Bład odczytu pliku ze skryptami SQL dla tej wersji Insert GT 1." & GTStruct.GTWersja.ToString & ": " & SQLSkryptFileWersje, Nothing, Nothing, Nothing)
             ZamknijSQL()
+            End
         End Try
 
 
         If (SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(SQLSkryptFileWersje, 7, False, Nothing)) = False Then
             blad("Błąd ładowania skryptów SQL dla tej wersji Insert GT", Nothing, Nothing, Nothing)
             ZamknijSQL()
+            End
         End If
 
 
@@ -508,7 +511,7 @@ Partial Public Class Form1
 
         Dim Ret As Boolean
 
-        tmp_nazwa_pliku = Path.Combine(Path.GetDirectoryName(Path.GetFullPath(Environment.CommandLine.Replace("""", "").Split(CChar("."))(0))), "Skrypty")
+        tmp_nazwa_pliku = Path.Combine(Application.StartupPath, "Skrypty")
         ddsz = New Deszyfruj_Szyfruj(Path.Combine(tmp_nazwa_pliku, NazwaPliku), Form1.ProgramNumer, False, Nothing)
 
         ' Zero is the only result treated as a successful decryption.

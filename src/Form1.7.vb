@@ -89,7 +89,7 @@ Partial Public Class Form1
                 If ok Then
                     ' Runs inside the same transaction as the table creation, so a later rollback
                     ' undoes it too.
-                    skrypt(False, False, tr)
+                    ok = skrypt(False, False, tr)
                     ' True here, False at the start of the method. A non-empty result again means
                     ' an error and turns the whole transaction into a rollback.
                     komunikat = SkryptOdinstalowaniaGT(True, tr)

@@ -109,6 +109,48 @@ Public Class TestyZasad
     End Sub
 
     <Test>
+    Public Sub Start_BladSkryptuProcedur_WycofujeTworzenieWidoku()
+        f = Uruchom()
+        Sql("DROP VIEW dbo.ralsaza_vwp_OpiekunProfil")
+        Sql("DROP PROCEDURE dbo.spTw_Instynkt")
+        Odpowiedz(OK)
+        Assert.That(Wywolaj(f, "sprawdz_tbl"), [Is].False)
+        Assert.That(Wartosc("SELECT object_id('dbo.ralsaza_vwp_OpiekunProfil')"), [Is].EqualTo(DBNull.Value))
+    End Sub
+
+    ''' <summary>
+    ''' Run only as a child process by the test below, since the program ends its process: the
+    ''' start, and what it showed written to the file in PROFIL_WIDZIANE when the process ends.
+    ''' </summary>
+    <Test, Explicit>
+    Public Sub StartWKopii()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() File.WriteAllLines(Environment.GetEnvironmentVariable("PROFIL_WIDZIANE"), Widziane)
+        f = Uruchom(OK)
+    End Sub
+
+    <Test>
+    Public Sub Start_ZKataloguZKropka_BrakLubBladSkryptowWersji_KonczyProgram()
+        Dim kopia As String = Path.Combine(Path.GetTempPath(), "Profilowanie.Grid"), plik As String = Path.GetTempFileName()
+        If Directory.Exists(kopia) Then Directory.Delete(kopia, True)
+        FileIO.FileSystem.CopyDirectory(Environment.CurrentDirectory, kopia)
+        Dim wersje As String = Path.Combine(kopia, "Skrypty", "profil_grid_122_183.sql.trc")
+        For Each przypadek As String() In {New String() {"brak", "Brak pliku ze skryptami SQL dla tej wersji Insert GT", wersje}, New String() {"pusty", "Błąd ładowania skryptów SQL dla tej wersji Insert GT", "GT"}}
+            If przypadek(0) = "brak" Then File.Delete(wersje) Else File.WriteAllText(wersje, "")
+            Dim p As New ProcessStartInfo("mono", "nunit3-console.exe ProfilowanieGrid.Testy.dll --inprocess --workers=0 --noresult --where ""test == ProfilowanieGrid.Testy.TestyZasad.StartWKopii""") With {.UseShellExecute = False, .WorkingDirectory = kopia, .RedirectStandardOutput = True}
+            p.EnvironmentVariables("PROFIL_WIDZIANE") = plik
+            Using pr As Process = Process.Start(p)
+                pr.BeginOutputReadLine()
+                pr.WaitForExit(150000)
+            End Using
+            Dim poZalogowaniu As String() = File.ReadAllLines(plik).Skip(2).ToArray
+            Assert.That(poZalogowaniu.Length, [Is].EqualTo(1), przypadek(0) & ": " & String.Join(" / ", poZalogowaniu))
+            Assert.That(poZalogowaniu(0), Does.StartWith("Błąd|" & przypadek(1)).And.EndsWith(przypadek(2)), przypadek(0))
+        Next
+        Directory.Delete(kopia, True)
+        File.Delete(plik)
+    End Sub
+
+    <Test>
     Public Sub Start_PodmiotDemo_BezWersjiProbnej()
         Sql("UPDATE dbo.pd_Firma SET pd_NIP = '123-456-78-90'")
         f = Uruchom(OK)
