@@ -378,9 +378,9 @@ Partial Public Class Form1
         Dim aB As Integer = Int(wsp.Height * 0.8)
 
         Me.Size = New Size(If(Me.Size.Width < a8, a8, Me.Size.Width), If(Me.Size.Height < aB, aB, Me.Size.Height))
-        ' Centring uses only the working area's size. A 1536x832 form in a 1920x1040 area is
+        ' Centred in the working area: a 1536x832 form in a 1920x1040 area at the origin is
         ' placed at (192, 104).
-        Me.Location = New Point(Int((wsp.Width - Me.Size.Width) / 2), Int((wsp.Height - Me.Size.Height) / 2))
+        Me.Location = New Point(wsp.X + Int((wsp.Width - Me.Size.Width) / 2), wsp.Y + Int((wsp.Height - Me.Size.Height) / 2))
     End Sub
 
 End Class

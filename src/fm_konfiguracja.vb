@@ -30,9 +30,10 @@ Public Class fm_konfiguracja
         ' Zero allows only the customer options, e.g. 5 enables customers and products and
         ' disables the rest.
         ch_OgraniczKh.Checked = Form1.konf.VBool1 AndAlso Form1.konf.VBool5 AndAlso (Form1.Liczba_Stanowisk = 0 OrElse (Form1.Liczba_Stanowisk And 1) = 1)
-        ' This is set after ch_OgraniczKh, so its CheckedChanged can then enable or clear
-        ' ch_OgraniczKh.
+        ' This is set after ch_OgraniczKh, so its CheckedChanged can then clear ch_OgraniczKh;
+        ' the enabling is set here too, since an unchanged value raises no CheckedChanged.
         ch_OgraniczKhDok.Checked = Form1.konf.VBool5 AndAlso (Form1.Liczba_Stanowisk = 0 OrElse (Form1.Liczba_Stanowisk And 1) = 1)
+        ch_OgraniczKh.Enabled = ch_OgraniczKhDok.Checked
         ch_OgraniczDokDni.Checked = (Form1.konf.VBool6 AndAlso (Form1.Liczba_Stanowisk And 2) = 2) And Form1.GTStruct.GTWersja >= 6900
         ch_OgraniczDokWyst.Checked = (Form1.konf.VBool7 AndAlso (Form1.Liczba_Stanowisk And 8) = 8) And Form1.GTStruct.GTWersja >= 6900
         ch_OgraniczTw.Checked = (Form1.konf.VBool4 AndAlso (Form1.Liczba_Stanowisk And 4) = 4) And Form1.GTStruct.GTWersja >= 6900
