@@ -11,7 +11,7 @@ Public Class TestyZadan
         f = Uruchom()
         Assert.That(Pokazano("Aktywowano czasową wersję próbną") AndAlso Pokazano("Zainicjowano..."), String.Join(" / ", Widziane))
         For Each obiekt As String In {"ralsaza_OpiekunProfil", "ralsaza_OpiekunDni", "ralsaza_DokWystawilProfil", "ralsaza_TowaryProfil", "ralsaza_vwp_OpiekunProfil"}
-            Assert.That(Wartosc("SELECT object_id('dbo." & obiekt & "')"), [Is].Not.Null, obiekt)
+            Assert.That(Wartosc("SELECT object_id('dbo." & obiekt & "')"), [Is].Not.EqualTo(DBNull.Value), obiekt)
         Next
         Assert.That(Definicja("spDok_ListaZamowien"), Does.Contain("ralsaza_vwp_OpiekunProfil").And.Contains("WITH ENCRYPTION"))
         Assert.That(Definicja("spSub_InfTwRuch"), Does.Not.Contain("***"))
