@@ -120,31 +120,42 @@ Public Class TestyZasad
 
     ''' <summary>
     ''' Run only as a child process by the test below, since the program ends its process: the
-    ''' start, and what it showed written to the file in PROFIL_WIDZIANE when the process ends.
+    ''' SQL in PROFIL_SQL, the start, and what it showed written to the file in PROFIL_WIDZIANE
+    ''' when the start ends, the main window loaded or the process ended.
     ''' </summary>
     <Test, Explicit>
     Public Sub StartWKopii()
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() File.WriteAllLines(Environment.GetEnvironmentVariable("PROFIL_WIDZIANE"), Widziane)
-        f = Uruchom(OK)
+        Dim zapisz As EventHandler = Sub() File.WriteAllLines(Environment.GetEnvironmentVariable("PROFIL_WIDZIANE"), Widziane)
+        AddHandler AppDomain.CurrentDomain.ProcessExit, zapisz
+        If Environment.GetEnvironmentVariable("PROFIL_SQL") <> "" Then Sql(Environment.GetEnvironmentVariable("PROFIL_SQL"))
+        f = Uruchom(OK, OK)
+        zapisz(Nothing, Nothing)
     End Sub
 
     <Test>
-    Public Sub Start_ZKataloguZKropka_BrakLubBladSkryptowWersji_KonczyProgram()
+    Public Sub Start_ZKataloguZKropka_CzytaSkrypty_AKonczyGdyBrakLubBladSkryptowWersji()
         Dim kopia As String = Path.Combine(Path.GetTempPath(), "Profilowanie.Grid"), plik As String = Path.GetTempFileName()
         If Directory.Exists(kopia) Then Directory.Delete(kopia, True)
         FileIO.FileSystem.CopyDirectory(Environment.CurrentDirectory, kopia)
+        Dim poZalogowaniu As Func(Of String, String()) =
+            Function(przed)
+                Dim p As New ProcessStartInfo("mono", "nunit3-console.exe ProfilowanieGrid.Testy.dll --inprocess --workers=0 --noresult --where ""test == ProfilowanieGrid.Testy.TestyZasad.StartWKopii""") With {.UseShellExecute = False, .WorkingDirectory = kopia, .RedirectStandardOutput = True}
+                p.EnvironmentVariables("PROFIL_WIDZIANE") = plik
+                p.EnvironmentVariables("PROFIL_SQL") = przed
+                Using pr As Process = Process.Start(p)
+                    pr.BeginOutputReadLine()
+                    pr.WaitForExit(150000)
+                End Using
+                Return File.ReadAllLines(plik).Skip(2).ToArray
+            End Function
+        Dim widziane As String() = poZalogowaniu("UPDATE dbo.pd_Firma SET pd_NIP = '9999999999'")
+        Assert.That(widziane, Has.Some.Contains("Zainicjowano...").And.None.StartsWith("Błąd|"), String.Join(" / ", widziane))
         Dim wersje As String = Path.Combine(kopia, "Skrypty", "profil_grid_122_183.sql.trc")
         For Each przypadek As String() In {New String() {"brak", "Brak pliku ze skryptami SQL dla tej wersji Insert GT", wersje}, New String() {"pusty", "Błąd ładowania skryptów SQL dla tej wersji Insert GT", "GT"}}
             If przypadek(0) = "brak" Then File.Delete(wersje) Else File.WriteAllText(wersje, "")
-            Dim p As New ProcessStartInfo("mono", "nunit3-console.exe ProfilowanieGrid.Testy.dll --inprocess --workers=0 --noresult --where ""test == ProfilowanieGrid.Testy.TestyZasad.StartWKopii""") With {.UseShellExecute = False, .WorkingDirectory = kopia, .RedirectStandardOutput = True}
-            p.EnvironmentVariables("PROFIL_WIDZIANE") = plik
-            Using pr As Process = Process.Start(p)
-                pr.BeginOutputReadLine()
-                pr.WaitForExit(150000)
-            End Using
-            Dim poZalogowaniu As String() = File.ReadAllLines(plik).Skip(2).ToArray
-            Assert.That(poZalogowaniu.Length, [Is].EqualTo(1), przypadek(0) & ": " & String.Join(" / ", poZalogowaniu))
-            Assert.That(poZalogowaniu(0), Does.StartWith("Błąd|" & przypadek(1)).And.EndsWith(przypadek(2)), przypadek(0))
+            widziane = poZalogowaniu("")
+            Assert.That(widziane.Length, [Is].EqualTo(1), przypadek(0) & ": " & String.Join(" / ", widziane))
+            Assert.That(widziane(0), Does.StartWith("Błąd|" & przypadek(1)).And.EndsWith(przypadek(2)), przypadek(0))
         Next
         Directory.Delete(kopia, True)
         File.Delete(plik)
