@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Prepares the main window after the start checks and loads the employees. False stops the

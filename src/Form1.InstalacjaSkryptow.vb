@@ -3,7 +3,6 @@ Imports System.Collections.Generic
 Imports Wspolne_RALSAZA
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Private WithEvents DaneChW As DataGridView
     Private WithEvents DaneTwGrN As DataGridView

@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 Imports Wspolne_RALSAZA
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
 #Region "deklaracje"
 

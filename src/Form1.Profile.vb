@@ -2,7 +2,6 @@ Imports System.Data
 Imports System.Data.SqlClient
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
 
     Private Sub LoadOgraniczenieWyst()

@@ -9,7 +9,6 @@ Imports Wspolne_RALSAZA.Wspolne_FirmyDB
 
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
 
 

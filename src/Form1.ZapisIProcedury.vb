@@ -1,5 +1,4 @@
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Public Function load_dane() As Boolean
         Dim czy_ok As Boolean
