@@ -468,41 +468,40 @@ Partial Public Class Form1
 
 #Region "Zmiana 20140403"
     ''' <summary>
-    ''' Although named CellContentClick, this is wired to CellDoubleClick. Double-clicking a row in
-    ''' the W grid moves it back, just like the remove button.
+    ''' Double-clicking a row in the W grid moves it back, just like the remove button.
     ''' </summary>
-    Private Sub daneOpW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneOpW.CellDoubleClick
+    Private Sub DaneOpW_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneOpW.CellDoubleClick
         bt_KhOpUsun_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub daneChW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneChW.CellDoubleClick
+    Private Sub DaneChW_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneChW.CellDoubleClick
         bt_KhChUsun_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub daneChN_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneChN.CellDoubleClick
+    Private Sub DaneChN_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneChN.CellDoubleClick
         bt_KhChDodaj_Click(Nothing, Nothing)
     End Sub
 
     ''' <summary>
     ''' Double-clicking a row in the N grid adds it, just like the add button.
     ''' </summary>
-    Private Sub daneOpN_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneOpN.CellDoubleClick
+    Private Sub DaneOpN_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneOpN.CellDoubleClick
         bt_KhOpDodaj_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub DaneTwGrW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwGrW.CellDoubleClick
+    Private Sub DaneTwGrW_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwGrW.CellDoubleClick
         bt_TwGr_Usun_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub DaneTwGrN_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwGrN.CellDoubleClick
+    Private Sub DaneTwGrN_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwGrN.CellDoubleClick
         bt_TwGr_Dodaj_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub DaneTwChW_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwChW.CellDoubleClick
+    Private Sub DaneTwChW_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwChW.CellDoubleClick
         bt_TwChUsun_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub DaneTwChN_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwChN.CellDoubleClick
+    Private Sub DaneTwChN_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DaneTwChN.CellDoubleClick
         bt_TwChDodaj_Click(Nothing, Nothing)
     End Sub
 
@@ -517,17 +516,17 @@ Partial Public Class Form1
         ' startup check, this runs without a transaction.
         If fm.ReinstallProcedury Then
             'przebudowa procedur
-            Dim zainstalowa1 As Boolean
+            Dim odinstalowano As Boolean
 
-            zainstalowa1 = skrypt(True, False, Nothing)
+            odinstalowano = skrypt(True, False, Nothing)
             ' The customer filter is rebuilt only when skrypt succeeded and the GT version is 3900
             ' or later.
-            If zainstalowa1 AndAlso GTStruct.GTWersja >= 3900 Then
+            If odinstalowano AndAlso GTStruct.GTWersja >= 3900 Then
                 BlokadaKontrahentowFiltr(True, False, Nothing, False)
             End If
 
             ' The uninstall record is cleared only after a successful rebuild.
-            If zainstalowa1 Then
+            If odinstalowano Then
                 SkryptOdinstalowaniaGT_Skasuj(Nothing)
             End If
 

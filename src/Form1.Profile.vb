@@ -21,43 +21,43 @@ Partial Public Class Form1
         End If
 
 
-        Dim headerSql As String = "SELECT pw_WystSprzedZakup, pw_WystZamowienia, pw_WystMagazyn, pw_WystRozrachunki, pw_WystZestawienia" &
+        Dim sql_Wyst As String = "SELECT pw_WystSprzedZakup, pw_WystZamowienia, pw_WystMagazyn, pw_WystRozrachunki, pw_WystZestawienia" &
                                   " FROM [dbo].[ralsaza_DokWystawilProfil] WHERE pw_idUzytkownika=" & uz_combo
 
-        Dim dkh_res As Boolean = Wspolne_RALSAZA.sql_Select(GTStruct.SqlConn, True, dt_temp, headerSql, "Błąd odczytu informacji o blokadzie wg wystawiającego", Nothing, 1500, Nothing)
+        Dim res As Boolean = Wspolne_RALSAZA.sql_Select(GTStruct.SqlConn, True, dt_temp, sql_Wyst, "Błąd odczytu informacji o blokadzie wg wystawiającego", Nothing, 1500, Nothing)
         ' A failed query, a missing row or a NULL column all leave the box unchecked.
-        If dkh_res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystSprzedZakup")) Then
+        If res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystSprzedZakup")) Then
             ch_wyst_FSFZ.Checked = dt_temp.Rows(0).Item("pw_WystSprzedZakup")
         Else
             ch_wyst_FSFZ.Checked = False
         End If
 
-        If dkh_res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystZamowienia")) Then
+        If res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystZamowienia")) Then
             ch_wyst_ZKZD.Checked = dt_temp.Rows(0).Item("pw_WystZamowienia")
         Else
             ch_wyst_ZKZD.Checked = False
         End If
 
-        If dkh_res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystMagazyn")) Then
+        If res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystMagazyn")) Then
             ch_wyst_MAG.Checked = dt_temp.Rows(0).Item("pw_WystMagazyn")
         Else
             ch_wyst_MAG.Checked = False
         End If
 
-        If dkh_res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystRozrachunki")) Then
+        If res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystRozrachunki")) Then
             ch_wyst_ROZ.Checked = dt_temp.Rows(0).Item("pw_WystRozrachunki")
         Else
             ch_wyst_ROZ.Checked = False
         End If
 
-        If dkh_res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystZestawienia")) Then
+        If res AndAlso dt_temp.Rows.Count > 0 AndAlso Not IsDBNull(dt_temp.Rows(0).Item("pw_WystZestawienia")) Then
             ch_wyst_ZST.Checked = dt_temp.Rows(0).Item("pw_WystZestawienia")
         Else
             ch_wyst_ZST.Checked = False
         End If
 
         ' zapisane is set only after a successful read; on failure it keeps its previous value.
-        If dkh_res Then zapisane = True
+        If res Then zapisane = True
     End Sub
 
     Public Sub opiekun_cecha_db_load()
@@ -258,15 +258,15 @@ Partial Public Class Form1
         Return res_zap_prof
     End Function
 
-    Private Function load_prac_dt(ByVal x As Short, ByVal y As Short, ByVal txt As String, ByVal dane As DataGridView, ByVal shb As Boolean) As DataTable
+    Private Function load_prac_dt(ByVal x As Short, ByVal y As Short, ByVal txt As String, ByVal dane As DataGridView, ByVal PokazPodpowiedz As Boolean) As DataTable
         Dim dp_t As New DataTable
         Dim uz_combo As String
         If mgx_combo.SelectedIndex >= 0 Then
             uz_combo = pracownicy.Rows(mgx_combo.SelectedIndex).Item("uz_id").ToString.Trim
         Else
-            ' shb controls only the hint; Nothing is returned either way when no employee is
-            ' selected.
-            If shb Then
+            ' PokazPodpowiedz controls only the hint; Nothing is returned either way when no employee
+            ' is selected.
+            If PokazPodpowiedz Then
                 ToolTip1.Show(txt, Me, x, y, 1)
                 ToolTip1.Show(txt, Me, x, y, 5000)
             End If
@@ -373,10 +373,10 @@ Partial Public Class Form1
         Dim wsp As Rectangle = Screen.GetWorkingArea(Me.Location)
         ' The form is enlarged to at least 80% of the working area but never shrunk. A 1920x1040
         ' area gives at least 1536x832.
-        Dim a8 As Integer = Int(wsp.Width * 0.8)
-        Dim aB As Integer = Int(wsp.Height * 0.8)
+        Dim minSzerokosc As Integer = Int(wsp.Width * 0.8)
+        Dim minWysokosc As Integer = Int(wsp.Height * 0.8)
 
-        Me.Size = New Size(If(Me.Size.Width < a8, a8, Me.Size.Width), If(Me.Size.Height < aB, aB, Me.Size.Height))
+        Me.Size = New Size(If(Me.Size.Width < minSzerokosc, minSzerokosc, Me.Size.Width), If(Me.Size.Height < minWysokosc, minWysokosc, Me.Size.Height))
         ' Centred in the working area: a 1536x832 form in a 1920x1040 area at the origin is
         ' placed at (192, 104).
         Me.Location = New Point(wsp.X + Int((wsp.Width - Me.Size.Width) / 2), wsp.Y + Int((wsp.Height - Me.Size.Height) / 2))

@@ -502,7 +502,7 @@ Partial Public Class Form1
     Private Function InstalujTransformateF9(ByVal NazwaPliku As String, ByVal NazwaTabeliSQL As String,
                                             ByVal NazwaPolaSQL As String, ByVal NawaPolaWhereSQL As String,
                                             ByVal trans As System.Data.SqlClient.SqlTransaction) As Boolean
-        Dim tmp_nazwa_pliku As String
+        Dim KatalogSkryptow As String
         Dim TransformaBinDane As Byte() = {}
         Dim ddsz As Deszyfruj_Szyfruj
         Dim KomendaSQL As System.Data.SqlClient.SqlCommand
@@ -510,8 +510,8 @@ Partial Public Class Form1
 
         Dim Ret As Boolean
 
-        tmp_nazwa_pliku = Path.Combine(Application.StartupPath, "Skrypty")
-        ddsz = New Deszyfruj_Szyfruj(Path.Combine(tmp_nazwa_pliku, NazwaPliku), Form1.ProgramNumer, False, Nothing)
+        KatalogSkryptow = Path.Combine(Application.StartupPath, "Skrypty")
+        ddsz = New Deszyfruj_Szyfruj(Path.Combine(KatalogSkryptow, NazwaPliku), Form1.ProgramNumer, False, Nothing)
 
         ' Zero is the only result treated as a successful decryption.
         If ddsz.DeszyfrujToByte(TransformaBinDane) = 0 Then

@@ -20,8 +20,8 @@ Partial Public Class Form1
         If czy_ok = True Then
             mgx_combo.Items.Clear()
             ile_records = 0
-            ' The combo is filled in pracownicy row order. bt_ok_Click maps SelectedIndex straight
-            ' back to pracownicy.Rows, so both must keep the same order and row count.
+            ' The combo is filled in pracownicy row order. bt_ZapiszUstawienia_Click maps SelectedIndex
+            ' straight back to pracownicy.Rows, so both must keep the same order and row count.
             For Each row As DataRow In pracownicy.Rows
                 mgx_combo.Items.Add(row.Item("uz_login"))
                 ile_records = ile_records + 1
@@ -66,7 +66,7 @@ Partial Public Class Form1
         End If
         Application.DoEvents()
     End Sub
-    Private Sub bt_ok_Click(sender As Object, e As EventArgs) Handles bt_ZapiszUstawienia.Click
+    Private Sub bt_ZapiszUstawienia_Click(sender As Object, e As EventArgs) Handles bt_ZapiszUstawienia.Click
         Dim czy_ok As Boolean
         Dim nr_pracWybranegoMagazyniera As Integer
 
