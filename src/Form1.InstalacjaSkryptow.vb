@@ -17,7 +17,6 @@ Partial Public Class Form1
         ' and the success message. Returns False when the user declines, the license check fails,
         ' the transaction cannot begin, or a script or the commit fails.
         Dim nazwaskryptu As String
-        Dim VersionStart As String
 
         ' Every early Exit Function returns False; only the final assignment reports the real
         ' result.
@@ -92,7 +91,7 @@ Partial Public Class Form1
             'teraz skrypt Profilowania GRID Zamówień
             nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 1)
             If String.IsNullOrEmpty(nazwaskryptu) Then
-                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Zamówień" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Zamówień" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
             Else
                 SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 
@@ -109,7 +108,7 @@ Partial Public Class Form1
             'teraz skrypt Profilowania GRID FS/FZ
             nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 2)
             If String.IsNullOrEmpty(nazwaskryptu) Then
-                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID FS/FZ" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID FS/FZ" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
             Else
                 SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 
@@ -126,7 +125,7 @@ Partial Public Class Form1
             'teraz skrypt Profilowania GRID Zestawień sprzedaży
             nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 4)
             If String.IsNullOrEmpty(nazwaskryptu) Then
-                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Zestawień sprzedaży" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Zestawień sprzedaży" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
             Else
                 SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 
@@ -143,7 +142,7 @@ Partial Public Class Form1
             'teraz skrypt Profilowania GRID Należności
             nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 5)
             If String.IsNullOrEmpty(nazwaskryptu) Then
-                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Należności" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Należności" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
             Else
                 SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 
@@ -160,7 +159,7 @@ Partial Public Class Form1
             'teraz skrypt Profilowania GRID Informatora Towarów
             nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 8)
             If String.IsNullOrEmpty(nazwaskryptu) Then
-                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Informatora Towarów" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Informatora Towarów" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
             Else
                 SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 
@@ -168,7 +167,7 @@ Partial Public Class Form1
                     'sprawdźmy czy Gwiazdka
                     If SprawdzNip(GTStruct.SqlConn, NIPGwiazdki, False, trans) Then
                         If String.IsNullOrEmpty(nazwaskryptu) Then
-                            blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Informatora Towarów Wersja z gwiazdkami" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                            blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Informatora Towarów Wersja z gwiazdkami" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
                         Else
                             ' The star variant is built from the original-version script, because
                             ' the text replaced below is searched for there. The profiling version
@@ -230,7 +229,7 @@ Partial Public Class Form1
             'teraz skrypt Profilowania GRID Informatora Kontrahentów
             nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 9)
             If String.IsNullOrEmpty(nazwaskryptu) Then
-                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Informatora Kontrahentów" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Informatora Kontrahentów" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
             Else
                 SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 
@@ -247,7 +246,7 @@ Partial Public Class Form1
             'teraz skrypt Profilowania GRID Dokumentów Magazynowych
             nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 10)
             If String.IsNullOrEmpty(nazwaskryptu) Then
-                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Dokumentów Magazynowych" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Dokumentów Magazynowych" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
             Else
                 SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 
@@ -267,7 +266,7 @@ Partial Public Class Form1
                 'teraz skrypt Profilowania GRID List Towarów
                 nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 17)
                 If String.IsNullOrEmpty(nazwaskryptu) Then
-                    blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID List Towarów" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                    blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID List Towarów" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
                 Else
                     SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 
@@ -283,7 +282,7 @@ Partial Public Class Form1
                 'teraz skrypt Profilowania GRID Instynktu Towarów
                 nazwaskryptu = SQLSkryptyTabeleWersja.znajdz_wersje_skryptu(oryginalna, Wersja, 18)
                 If String.IsNullOrEmpty(nazwaskryptu) Then
-                    blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Instynktu Towarów" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: Insert GT 1.22-1.83")
+                    blad("Baza: " & GTStruct.GTNazwaPodmiotu & " - brak skryptu Profilowania GRID Instynktu Towarów" & vbNewLine & "Dla tej wersji GT: 1." & Wersja.ToString() & vbNewLine & "Obsługiwane wersje: " & Reg_Proj_ObslugiwaneWersje)
                 Else
                     SkryptSQL = CzytajSkrypt169(nazwaskryptu, True, oryginalna)
 

@@ -151,7 +151,7 @@ Partial Public Class Form1
                     If LicInfo.WczytajInternetLicenseDB(Nothing, False) AndAlso NowaWersja.NewProgramVersionRightsRequired <= WersjaUprawenien Then
                         aktualizacja = True
                     Else
-                        MsgBox("Jest dostępna nowa wersja programu." & Chr(13) & Chr(10) & NowaWersja.NewProgramVersionDescription & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "NIE MASZ UPRAWNIEŃ DO TEJ WERSJI PROGRAMU." & Chr(13) & Chr(10) & "NALEŻY WYKUPIĆ AKTUALIZACJĘ!", MsgBoxStyle.OkOnly, "Informacja")
+                        MsgBox("Jest dostępna nowa wersja programu." & vbCrLf & NowaWersja.NewProgramVersionDescription & vbCrLf & vbCrLf & "NIE MASZ UPRAWNIEŃ DO TEJ WERSJI PROGRAMU." & vbCrLf & "NALEŻY WYKUPIĆ AKTUALIZACJĘ!", MsgBoxStyle.OkOnly, "Informacja")
                     End If
                 Else
                     aktualizacja = True
@@ -194,7 +194,7 @@ Partial Public Class Form1
     Private Sub pic_NowaWersja_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic_NowaWersja.Click
         ' Checks rights before reusing the menu handler, which ignores its sender and e arguments.
         If Me.NowaWersja.NewProgramVersionRightsRequired > WersjaUprawenien Then
-            blad("Nowa wersja programu wymaga zakupienia aktualizacji." & Chr(13) & Chr(10) & "Aktualizacja niemożliwa.", Nothing, Nothing, Nothing)
+            blad("Nowa wersja programu wymaga zakupienia aktualizacji." & vbCrLf & "Aktualizacja niemożliwa.", Nothing, Nothing, Nothing)
         Else
             MeTopMost(Me)
             SprawdzCzyNowaWersjaToolStripMenuItem_Click(Nothing, Nothing)
@@ -205,7 +205,7 @@ Partial Public Class Form1
         Dim NazwaPliku As String
         ' Quotes are stripped from the executable path before taking its directory. When no
         ' directory part remains, the current directory is used instead.
-        NazwaPliku = System.IO.Path.GetDirectoryName(Environment.GetCommandLineArgs(0).Replace(Chr(34), "").Replace("""", "").Replace(Chr(34), "").Trim)
+        NazwaPliku = System.IO.Path.GetDirectoryName(Environment.GetCommandLineArgs(0).Replace(Chr(34), "").Trim)
         If String.IsNullOrEmpty(NazwaPliku) Then
             NazwaPliku = Environment.CurrentDirectory
         End If
@@ -224,7 +224,7 @@ Partial Public Class Form1
                 blad("Błąd uruchomienia opisu", ex, Nothing, Nothing)
             End Try
         Else
-            blad("Zbyt długa ścieżka-katalog dostępu do pliku pomocy" & Chr(13) & Chr(10) & NazwaPliku, Nothing, Nothing, Nothing)
+            blad("Zbyt długa ścieżka-katalog dostępu do pliku pomocy" & vbCrLf & NazwaPliku, Nothing, Nothing, Nothing)
         End If
     End Sub
 #End Region

@@ -165,12 +165,9 @@ Partial Public Class Form1
 
         Dim dtz As DataTable = DvDaneZ.DataSource
         Dim dtd As DataTable = DvDaneDo.DataSource
-        Dim ids As DataColumn() = New DataColumn(0) {}
-        Dim idCol As DataColumn = dtz.Columns(0)
-        ids(0) = idCol
         ' The primary key on column 0 lets Rows.Find locate the chosen ids. Setting it throws if
         ' column 0 holds nulls or duplicate values, and it is removed again at the end.
-        dtz.PrimaryKey = ids
+        dtz.PrimaryKey = New DataColumn() {dtz.Columns(0)}
 
         For Each iddo As Integer In wybr
             Dim rw As DataRow = dtz.Rows.Find(iddo)
@@ -194,11 +191,9 @@ Partial Public Class Form1
         dtz.PrimaryKey = Nothing
         ' Any call that gets this far marks the profile unsaved, even when no row moved.
         zapisane = False
-        Exit Sub
     End Sub
 
     Private Function zapisz_profilDni(ByVal idUsr As Integer) As Boolean
-        Dim res_zap_profDni As Boolean
         ' The old row is deleted and a new one inserted in one batch. An unchecked box stores -1
         ' in place of the day count.
         Dim profilSql As String = "DELETE FROM dbo.ralsaza_OpiekunDni WHERE pd_idUzytkownika=" & idUsr.ToString &
@@ -206,12 +201,10 @@ Partial Public Class Form1
                             "VALUES (" & idUsr.ToString & "," & If(ch_dni_FSFZ.Checked, num_dni_FSFZ.Value, -1) &
                             "," & If(ch_dni_ZKZD.Checked, num_dni_ZKZD.Value, -1) & "," & If(ch_dni_MAG.Checked, num_dni_MAG.Value, -1) &
                             "," & If(ch_dni_ROZ.Checked, num_dni_ROZ.Value, -1) & "," & If(ch_dni_ZST.Checked, num_dni_ZST.Value, -1) & ")"
-        res_zap_profDni = Wspolne_RALSAZA.sql_Exec(GTStruct.SqlConn, True, profilSql, "Błąd zapisu danych profilu DNI", Nothing, Nothing, 1500)
-        Return res_zap_profDni
+        Return Wspolne_RALSAZA.sql_Exec(GTStruct.SqlConn, True, profilSql, "Błąd zapisu danych profilu DNI", Nothing, Nothing, 1500)
     End Function
 
     Private Function zapisz_profilWyst(ByVal idUsr As Integer) As Boolean
-        Dim res_zap_profWyst As Boolean
         ' Checked boxes are written as 1 and unchecked ones as 0, giving one row per user after
         ' the delete.
         Dim profilSql As String = "DELETE FROM dbo.ralsaza_DokWystawilProfil WHERE pw_idUzytkownika=" & idUsr.ToString &
@@ -219,8 +212,7 @@ Partial Public Class Form1
                         "VALUES (" & idUsr.ToString & "," & If(ch_wyst_FSFZ.Checked, "1", "0") &
                         "," & If(ch_wyst_ZKZD.Checked, "1", "0") & "," & If(ch_wyst_MAG.Checked, "1", "0") &
                         "," & If(ch_wyst_ROZ.Checked, "1", "0") & "," & If(ch_wyst_ZST.Checked, "1", "0") & ")"
-        res_zap_profWyst = Wspolne_RALSAZA.sql_Exec(GTStruct.SqlConn, True, profilSql, "Błąd zapisu danych profilu WYSTAWIAJĄCEGO", Nothing, Nothing, 1500)
-        Return res_zap_profWyst
+        Return Wspolne_RALSAZA.sql_Exec(GTStruct.SqlConn, True, profilSql, "Błąd zapisu danych profilu WYSTAWIAJĄCEGO", Nothing, Nothing, 1500)
     End Function
     Private Function zapisz_profil(ByVal idUsr As Integer, ByVal sTabela As String, ByVal DataTableGora As DataTable, ByVal DataTableDol As DataTable) As Boolean
         Dim res_zap_prof As Boolean = True

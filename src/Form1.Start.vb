@@ -26,7 +26,7 @@ Partial Public Class Form1
         Application.DoEvents()
 
 
-        NowaWersja.Init(Reg_Proj_Update_Url, Reg_Proj_XML, 7, True, Nothing, Nothing, Nothing, Nothing, 0, 0, "", Nothing)
+        NowaWersja.Init(Reg_Proj_Update_Url, Reg_Proj_XML, ProgramNumer, True, Nothing, Nothing, Nothing, Nothing, 0, 0, "", Nothing)
         LicInfo.SetUpMenu(PomocToolStripMenuItem)
         Application.DoEvents()
 
@@ -54,10 +54,10 @@ Partial Public Class Form1
 
         ' Copy the connection data out before Dispose; UstawSQL then opens the connection used by
         ' every later query.
-        fm_konf_baza.UstawSQLDaneBaza(Me.GTStruct)
+        fm_konf_baza.UstawSQLDaneBaza(GTStruct)
         fm_konf_baza.Dispose()
 
-        If UstawSQL(Me.GTStruct, Reg_Proj, Me) = False Then
+        If UstawSQL(GTStruct, Reg_Proj, Me) = False Then
             ZamknijSQL()
             End
         End If
@@ -127,9 +127,9 @@ Partial Public Class Form1
         Dim w_prog As Integer = konf.VInt10
 
 
-        ' A negative stored version is replaced by this build without asking. The prompt at 175
-        ' then does not fire.
-        If ((konf.VInt10 < 0)) Then
+        ' A negative stored version is replaced by this build without asking. The prompt for an
+        ' older stored version below then does not fire.
+        If konf.VInt10 < 0 Then
             konf.VInt10 = Reg_Proj_Wersja_Int
             konf.WriteConfig(Nothing, Nothing)
 
@@ -143,8 +143,8 @@ Partial Public Class Form1
         End If
 
         ' When the stored version is older and the user confirms, this build's number is stored.
-        ' Stations still on older builds will then get the prompt at 190.
-        If ((konf.VInt10 < Reg_Proj_Wersja_Int)) Then
+        ' Stations still on older builds will then get the prompt for a newer stored version.
+        If konf.VInt10 < Reg_Proj_Wersja_Int Then
             If (MsgBox("Uwaga !!!" & Environment.NewLine &
                        "Uruchomiono nowszą wersję programu. Zaleca się aktualizację programu na wszystkich stanowiskach. Czy kontynuować ?",
                        vbYesNo + vbQuestion + vbDefaultButton2, "Pytanie aktualizacja programu") = MsgBoxResult.Yes) Then
@@ -160,7 +160,7 @@ Partial Public Class Form1
 
 
         ' Answering Yes keeps the newer stored number; it is never lowered here.
-        If ((konf.VInt10 > Reg_Proj_Wersja_Int)) Then
+        If konf.VInt10 > Reg_Proj_Wersja_Int Then
             If (MsgBox("Uwaga !!!" & Environment.NewLine &
                        "Uruchomiono starszą wersję programu, niż ostatnio uruchamiana na innych stanowiskach (wersja: " & konf.VInt10.ToString & "). Mogą wystąpić problemy w działaniu. Zaleca się aktualizację programu na wszystkich stanowiskach. Czy kontynuować ?",
                        vbYesNo + vbQuestion + vbDefaultButton2, "Pytanie aktualizacja programu") = MsgBoxResult.No) Then
@@ -188,7 +188,7 @@ Partial Public Class Form1
         End Try
 
 
-        If (SQLSkryptyTabeleStale.Init_Skrypty_SQL_Tabele(SQLSkryptFileStaly, 7, False, Nothing)) = False Then
+        If (SQLSkryptyTabeleStale.Init_Skrypty_SQL_Tabele(SQLSkryptFileStaly, ProgramNumer, False, Nothing)) = False Then
             blad("Błąd ładowania skryptów SQL", Nothing, Nothing, Nothing)
             ZamknijSQL()
             End
@@ -285,7 +285,7 @@ Partial Public Class Form1
         End Try
 
 
-        If (SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(SQLSkryptFileWersje, 7, False, Nothing)) = False Then
+        If (SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(SQLSkryptFileWersje, ProgramNumer, False, Nothing)) = False Then
             blad("Błąd ładowania skryptów SQL dla tej wersji Insert GT", Nothing, Nothing, Nothing)
             ZamknijSQL()
             End
@@ -496,16 +496,15 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Decrypts a file from the Skrypty folder and stores it in NazwaPolaSQL of every row where
-    ''' NawaPolaWhereSQL = 1. The table and column names are concatenated into the statement, so
+    ''' NazwaPolaWhereSQL = 1. The table and column names are concatenated into the statement, so
     ''' they must be plain SQL identifiers; only the data is passed as a parameter.
     ''' </summary>
     Private Function InstalujTransformateF9(ByVal NazwaPliku As String, ByVal NazwaTabeliSQL As String,
-                                            ByVal NazwaPolaSQL As String, ByVal NawaPolaWhereSQL As String,
+                                            ByVal NazwaPolaSQL As String, ByVal NazwaPolaWhereSQL As String,
                                             ByVal trans As System.Data.SqlClient.SqlTransaction) As Boolean
         Dim KatalogSkryptow As String
         Dim TransformaBinDane As Byte() = {}
         Dim ddsz As Deszyfruj_Szyfruj
-        Dim KomendaSQL As System.Data.SqlClient.SqlCommand
         Dim cmd As System.Data.SqlClient.SqlCommand
 
         Dim Ret As Boolean
@@ -523,12 +522,11 @@ Partial Public Class Form1
                 cmd.Transaction = trans
                 cmd.CommandType = CommandType.Text
                 cmd.CommandTimeout = 600
-                cmd.CommandText = "UPDATE " & NazwaTabeliSQL & " SET " & NazwaPolaSQL & "=@ParamTrans WHERE " & NawaPolaWhereSQL & "=1"
-                KomendaSQL = cmd
+                cmd.CommandText = "UPDATE " & NazwaTabeliSQL & " SET " & NazwaPolaSQL & "=@ParamTrans WHERE " & NazwaPolaWhereSQL & "=1"
                 ' The size is taken from the decrypted data, so the whole array is sent as one
                 ' binary value.
-                KomendaSQL.Parameters.Add("@ParamTrans", SqlDbType.Image, TransformaBinDane.Length).Value = TransformaBinDane
-                KomendaSQL.ExecuteNonQuery()
+                cmd.Parameters.Add("@ParamTrans", SqlDbType.Image, TransformaBinDane.Length).Value = TransformaBinDane
+                cmd.ExecuteNonQuery()
                 Ret = True
             Catch ex As Exception
                 blad("Bład zapisu do bazy danych transformaty SQL. Opis błędu: " & ex.Message, Nothing, Nothing, Nothing)

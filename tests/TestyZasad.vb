@@ -32,15 +32,15 @@ Public Class TestyZasad
         Dim bez As String = Path.GetTempFileName()
         Try
             File.WriteAllLines(bez, File.ReadAllLines(wersje).Where(Function(l) Not l.StartsWith("9;")))
-            Form1.SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(bez, 7, False, Nothing)
+            Form1.SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(bez, Form1.ProgramNumer, False, Nothing)
             Assert.That(f.SkryptyDoDeinstalacji(), [Is].Empty)
-            Form1.SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(wersje, 7, False, Nothing)
+            Form1.SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(wersje, Form1.ProgramNumer, False, Nothing)
             File.WriteAllLines(bez, File.ReadAllLines(stale).Where(Function(l) Not l.StartsWith("7;")))
-            Form1.SQLSkryptyTabeleStale.Init_Skrypty_SQL_Tabele(bez, 7, False, Nothing)
+            Form1.SQLSkryptyTabeleStale.Init_Skrypty_SQL_Tabele(bez, Form1.ProgramNumer, False, Nothing)
             Assert.That(f.SkryptyDoDeinstalacji(), [Is].Empty)
         Finally
-            Form1.SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(wersje, 7, False, Nothing)
-            Form1.SQLSkryptyTabeleStale.Init_Skrypty_SQL_Tabele(stale, 7, False, Nothing)
+            Form1.SQLSkryptyTabeleWersja.Init_Skrypty_SQL_Tabele(wersje, Form1.ProgramNumer, False, Nothing)
+            Form1.SQLSkryptyTabeleStale.Init_Skrypty_SQL_Tabele(stale, Form1.ProgramNumer, False, Nothing)
             File.Delete(bez)
         End Try
     End Sub
