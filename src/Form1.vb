@@ -8,10 +8,6 @@ Imports System.ComponentModel
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' This field is declared without As, so its type is not fixed to String here. It is also per
-    ''' instance, unlike the Shared NIP fields below.
-    ''' </summary>
     Public NIPGwiazdki = "9999999999"
 
     ''Definicja Konfiguracji Programu -
@@ -60,38 +56,19 @@ Partial Public Class Form1
     ''' </summary>
     Public Shared demodata As Date = "2039/12/31"
     Public Shared Liczba_Stanowisk As Integer = 0
-    ''' <summary>
-    ''' With As New, each name gets its own DataTable, so pracownicy and pprac never share rows or
-    ''' columns.
-    ''' </summary>
     Public pracownicy, pprac As New DataTable
-    ''' <summary>
-    ''' An upper bound of 0 makes each array hold one element. That slot stays Nothing until a
-    ''' column is assigned to it.
-    ''' </summary>
     Public pmk1(0), pmk2(0) As DataColumn
     Public column1, column2 As DataColumn
     Public loaded As Boolean = False
     Public PracId As Integer = 0
-    ''' <summary>
-    ''' None of these tables is created here. Each one stays Nothing until it is assigned, so
-    ''' reading one earlier fails.
-    ''' </summary>
     Public DtOpN, DtOpW, DtChN, DtChW, DtTwGrN, DtTwGrW, DtTwChN, DtTwChW As DataTable
     Public zapisane As Boolean = True
 
-    ''' <summary>
-    ''' Shared, so one instance serves every Form1 in the process for its whole lifetime. A change
-    ''' made through one form is seen by all of them.
-    ''' </summary>
     Public Shared SQLSkryptyTabeleWersja As New Skrypty_SQL(Nothing, -1, False, Nothing)
     Public Shared SQLSkryptyTabeleStale As New Skrypty_SQL(Nothing, -1, False, Nothing)
     Public SQLSkryptFileStaly As String = "", SQLSkryptFileWersje As String = "" : Public SQLSkryptKatalog As String = ""
     Public Shared WersjaDoPisania As Boolean = False
     Public Shared GTStruct As New Wspolne_RALSAZA.StructBazaSQL_NonCOM
-    ''' <summary>
-    ''' This field holds Nothing until a configuration is assigned.
-    ''' </summary>
     Public Shared konf As Konfiguracja_RALSAZA
     Public NowaWersja As New UpdateProgramVersion("", "", -1)
 
@@ -102,10 +79,7 @@ Partial Public Class Form1
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' Finally makes sure the base class is disposed even if disposing the components throws.
         Try
-            ' When disposing is False, the call comes from the finalizer, and managed objects such
-            ' as components must not be touched.
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
