@@ -180,14 +180,14 @@ Partial Public Class Form1
         ' importing the rows back. Its rows then follow uz_sort, and the view sort is cleared
         ' afterwards.
         dtd.DefaultView.Sort = dtd.Columns("uz_sort").ColumnName
-        Dim DtTstn As DataTable = dtd.DefaultView.ToTable()
+        Dim DtPosortowana As DataTable = dtd.DefaultView.ToTable()
         dtd.DefaultView.Sort = ""
         dtd.Clear()
         dtd.PrimaryKey = Nothing
-        For Each rw As DataRow In DtTstn.Rows
+        For Each rw As DataRow In DtPosortowana.Rows
             dtd.ImportRow(rw)
         Next
-        DtTstn.Dispose()
+        DtPosortowana.Dispose()
         dtz.PrimaryKey = Nothing
         ' Any call that gets this far marks the profile unsaved, even when no row moved.
         zapisane = False

@@ -2,7 +2,6 @@ Partial Public Class Form1
 
     Public Function load_dane() As Boolean
         Dim czy_ok As Boolean
-        Dim ile_records As Integer
 
         czy_ok = True
         czy_ok = sql_Select(GTStruct.SqlConn, czy_ok, pracownicy, "select uz_id, " _
@@ -19,12 +18,10 @@ Partial Public Class Form1
 
         If czy_ok = True Then
             mgx_combo.Items.Clear()
-            ile_records = 0
             ' The combo is filled in pracownicy row order. bt_ZapiszUstawienia_Click maps SelectedIndex
             ' straight back to pracownicy.Rows, so both must keep the same order and row count.
             For Each row As DataRow In pracownicy.Rows
                 mgx_combo.Items.Add(row.Item("uz_login"))
-                ile_records = ile_records + 1
             Next
 
         End If
@@ -146,7 +143,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ZainstalujProcedury(PytajSieInstalacja As Boolean)
         If PytajSieInstalacja Then
-            If MsgBox("Czy na pewno chcesz " & IIf(False, "odinstalować", "zainstalować") + " skrypty profilowania" + NewLine(1) + "dla podmiotu: " & GTStruct.GTNazwaPodmiotu & " ?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Pytanie") = MsgBoxResult.No Then
+            If MsgBox("Czy na pewno chcesz zainstalować skrypty profilowania" & NewLine(1) & "dla podmiotu: " & GTStruct.GTNazwaPodmiotu & " ?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Pytanie") = MsgBoxResult.No Then
                 Exit Sub
             End If
         End If
