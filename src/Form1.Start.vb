@@ -502,15 +502,13 @@ Partial Public Class Form1
     Private Function InstalujTransformateF9(ByVal NazwaPliku As String, ByVal NazwaTabeliSQL As String,
                                             ByVal NazwaPolaSQL As String, ByVal NazwaPolaWhereSQL As String,
                                             ByVal trans As System.Data.SqlClient.SqlTransaction) As Boolean
-        Dim KatalogSkryptow As String
         Dim TransformaBinDane As Byte() = {}
         Dim ddsz As Deszyfruj_Szyfruj
         Dim cmd As System.Data.SqlClient.SqlCommand
 
         Dim Ret As Boolean
 
-        KatalogSkryptow = Path.Combine(Application.StartupPath, "Skrypty")
-        ddsz = New Deszyfruj_Szyfruj(Path.Combine(KatalogSkryptow, NazwaPliku), Form1.ProgramNumer, False, Nothing)
+        ddsz = New Deszyfruj_Szyfruj(Path.Combine(SQLSkryptKatalog, NazwaPliku), Form1.ProgramNumer, False, Nothing)
 
         ' Zero is the only result treated as a successful decryption.
         If ddsz.DeszyfrujToByte(TransformaBinDane) = 0 Then
